@@ -22,7 +22,7 @@ Module Declarations
     ''' The password comes before the user name. The return value is a Win32 error code, and 0 means
     ''' success.
     ''' </summary>
-    Declare Function WNetAddConnection2A Lib "mpr.dll" (ByRef lpNetResource As NETRESOURCE, ByRef lpszPassword As String, ByRef lpszUsername As String, ByVal dwFlags As Integer) As Integer
+    Declare Function WNetAddConnection2A Lib "mpr.dll" (ByRef lpNetResource As NETRESOURCE, ByVal lpszPassword As String, ByVal lpszUsername As String, ByVal dwFlags As Integer) As Integer
 
     ''' <summary>
     ''' These are bit flags and can be combined with Or. For example, CONNECT_TEMPORARY Or
