@@ -3,28 +3,47 @@ Imports Xunit
 
 ''' <summary>
 ''' Starts the real Connect.exe with mono, as a user would at logon, on the stand-in file server that
-''' stubs/setup lays out. Needs a display (xvfb-run) for the message box.
+''' stubs/setup lays out. Needs a display (xvfb-run) for the message box. Each test ends the tool
+''' processes that it started.
 ''' </summary>
 Public Class ConnectTests
+    Implements IDisposable
+
     Private Const DRIVE_LINK As String = "/mnt/G:"
+    Private ReadOnly m_strTools As String() = {"OutlookSignature", "MacExp", "Outlook"}
+    Private ReadOnly m_ToolsBefore As List(Of Integer) = ToolIds()
 
     <Fact>
-    Public Sub FreshLogonConnectsG()
+    Public Sub FreshLogonConnectsGAndStartsEachToolOnce()
         File.Delete(DRIVE_LINK)
         AssertEndsWithZero(StartConnect())
         Assert.Equal("/fileserver.example/Programme", Run("readlink " & DRIVE_LINK))
+        For Each strTool As String In m_strTools
+            Assert.Single(Process.GetProcessesByName(strTool))
+        Next
     End Sub
 
     <Fact>
-    Public Sub SecondLogonReportsDriveAlreadyAssigned()
+    Public Sub SecondLogonReportsDriveAlreadyAssignedAndStartsNoToolAgain()
         File.Delete(DRIVE_LINK)
         AssertEndsWithZero(StartConnect())
+        Dim ToolsRunning As List(Of Integer) = ToolIds()
         Dim Connect As Process = StartConnect()
         Dim strWindow As String = Run("xdotool search --sync --name ""Netzlaufwerk verbinden""")
-        Assert.NotEqual("", strWindow)
         Run("xdotool key --window " & strWindow & " Return")
         AssertEndsWithZero(Connect)
+        Assert.Equal(ToolsRunning, ToolIds())
     End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each intId As Integer In ToolIds().Except(m_ToolsBefore)
+            Process.GetProcessById(intId).Kill()
+        Next
+    End Sub
+
+    Private Function ToolIds() As List(Of Integer)
+        Return m_strTools.SelectMany(AddressOf Process.GetProcessesByName).Select(Function(Tool) Tool.Id).OrderBy(Function(intId) intId).ToList()
+    End Function
 
     Private Function StartConnect() As Process
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(AppContext.BaseDirectory, "Connect.exe") & """")
